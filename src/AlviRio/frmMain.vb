@@ -25,22 +25,23 @@ Public Class frmMain
         t.Enabled = True
 
         ConfigLabel.Visible = False
+        TrayIcon.Icon = Me.Icon
 
     End Sub
 
     Private Sub UpdateStatusBar()
         ConfigLabel.Text = StringTable.GetString1() & _
-                                Stats.MinsRefreshInterval.ToString() & _
+                                clsClosePopUps.MinsRefreshInterval.ToString() & _
                                 StringTable.GetString2() & _
-                                Stats.MaxAlertsPerWindow.ToString() & _
+                                clsClosePopUps.MaxAlertsPerWindow.ToString() & _
                                 StringTable.GetString3() & _
-                                Stats.MaxAlertsAppWide.ToString() & _
+                                clsClosePopUps.MaxAlertsAppWide.ToString() & _
                                 StringTable.GetString4() & _
-                                Stats.SpaceAlerttoRestartApp.ToString() & _
+                                clsClosePopUps.SpaceAlerttoRestartApp.ToString() & _
                                 StringTable.GetString5() & _
-                                Stats.SecondsDelayToRestart.ToString() & _
+                                clsClosePopUps.CPULow.ToString() & _
                                 StringTable.GetString6() & _
-                                Stats.MinutesDelayToRestart.ToString() & _
+                                clsClosePopUps.MinutesDelayToRestart.ToString() & _
                                 StringTable.GetString7()
     End Sub
 
@@ -63,8 +64,8 @@ Public Class frmMain
 
         busy = False
 
-        Dim old As AcadUserControlledWinInfo
-        Dim cur As AcadUserControlledWinInfo
+        Dim old As WindowApp
+        Dim cur As WindowApp
 
         For Each cur In Stats.AcadCurUserSession
             Me.UpdateListViewWithItem(cur)
@@ -79,11 +80,11 @@ Public Class frmMain
         Dim itemsToRemove As New List(Of ListViewItem)
 
         For Each lvi As ListViewItem In WindowList.Items
-            Dim tempAcadWni As AcadUserControlledWinInfo = _
-                CType(lvi.Tag, AcadUserControlledWinInfo)
+            Dim tempAcadWni As WindowApp = _
+                CType(lvi.Tag, WindowApp)
 
-            If tempAcadWni.IsClosed Then
-                Dim span As TimeSpan = Now - tempAcadWni.dtClosed
+            If tempAcadWni.Purged Then
+                Dim span As TimeSpan = Now - tempAcadWni.purgedtime
                 ' 2.5 * 6 = 15 seconds, six ticks of the 2500 ms timer. A closed row stays on show
                 ' that long after dtClosed and is then dropped.
                 If span.TotalSeconds > 2.5 * 6 Then
@@ -118,14 +119,14 @@ Public Class frmMain
     ''' The current session is searched before the old one, and the first match wins. Returns
     ''' Nothing when neither list holds the handle.
     ''' </summary>
-    Private Function GetTempAcadWinfFromLViewItem(ByVal lvi As ListViewItem) As AcadUserControlledWinInfo
-        For Each winf1 As AcadUserControlledWinInfo In Stats.AcadCurUserSession
+    Private Function GetTempAcadWinfFromLViewItem(ByVal lvi As ListViewItem) As WindowApp
+        For Each winf1 As WindowApp In Stats.AcadCurUserSession
             If winf1.hWnd.ToString = lvi.Text Then
                 Return winf1
             End If
         Next
 
-        For Each winf2 As AcadUserControlledWinInfo In Stats.AcadOldUserSession
+        For Each winf2 As WindowApp In Stats.AcadOldUserSession
             If winf2.hWnd.ToString = lvi.Text Then
                 Return winf2
             End If
@@ -135,7 +136,7 @@ Public Class frmMain
         Return Nothing
     End Function
 
-    Private Sub UpdateListViewWithItem(ByVal acWin As AcadUserControlledWinInfo)
+    Private Sub UpdateListViewWithItem(ByVal acWin As WindowApp)
 
         Dim lvItem As ListViewItem = Nothing
 
@@ -162,7 +163,7 @@ Public Class frmMain
             lvItem.Tag = acWin
 
             ' Runs before any column is filled, so every value below is read after it.
-            acWin.ProcessInfo()
+            acWin.GetUpdateCaption()
 
             Dim lvSubItem As ListViewItem.ListViewSubItem
 
@@ -171,15 +172,15 @@ Public Class frmMain
             ' same order as the columns in WindowList, or cells land under the wrong header.
             Try
                 lvSubItem = lvItem.SubItems(MainTitleColumn.Index)
-                lvSubItem.Text = acWin.MainWTitle
+                lvSubItem.Text = acWin.MainTitle
             Catch ex As Exception
-                lvSubItem = lvItem.SubItems.Add(acWin.MainWTitle)
+                lvSubItem = lvItem.SubItems.Add(acWin.MainTitle)
             End Try
 
             Try
                 lvSubItem = lvItem.SubItems(CaptionColumn.Index)
                 ' Reference comparison: only the main window's own row gets the suffix.
-                If acWin.AcadMainWin Is acWin Then
+                If acWin.MainApp Is acWin Then
                     lvSubItem.Text = acWin.Caption & StringTable.GetString8()
                 Else
                     lvSubItem.Text = acWin.Caption
@@ -194,8 +195,8 @@ Public Class frmMain
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
 
-            If Not acWin.ProcModule Is Nothing Then
-                lvSubItem.Text = acWin.GetTimeWatched.TotalMinutes.ToString(StringTable.GetString10())
+            If Not acWin.PMainModule Is Nothing Then
+                lvSubItem.Text = acWin.ExistingTime.TotalMinutes.ToString(StringTable.GetString10())
             End If
 
             Try
@@ -204,11 +205,11 @@ Public Class frmMain
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
 
-            If acWin.IsClosed Then
+            If acWin.Purged Then
                 lvItem.UseItemStyleForSubItems = True
                 lvSubItem.Text = StringTable.GetString11()
                 lvItem.ForeColor = Color.Red
-            ElseIf acWin.NotYetStarted Then
+            ElseIf acWin.IsEnabled Then
                 lvSubItem.Text = StringTable.GetString12()
             Else
                 lvSubItem.Text = StringTable.GetString13()
@@ -223,9 +224,9 @@ Public Class frmMain
             ' Reset to the placeholder every refresh so a closed or not-started window does not
             ' keep an old CPU figure.
             lvSubItem.Text = StringTable.GetString9()
-            If Not acWin.IsClosed AndAlso Not acWin.ProcProweProcessorTime Is Nothing AndAlso _
-                    Not acWin.HasNotStarted Then
-                lvSubItem.Text = (acWin.ProcProweProcessorTime.TotalProcessorTime.TotalMinutes.ToString(StringTable.GetString14()))
+            If Not acWin.Purged AndAlso Not acWin.theProcess Is Nothing AndAlso _
+                    Not acWin.HasExited Then
+                lvSubItem.Text = (acWin.theProcess.TotalProcessorTime.TotalMinutes.ToString(StringTable.GetString14()))
             End If
 
             Try
@@ -238,11 +239,11 @@ Public Class frmMain
                 lvSubItem.ForeColor = Color.Blue
             End Try
 
-            If acWin.IsClosed Then
+            If acWin.Purged Then
                 lvSubItem.Text = StringTable.GetString9()
             End If
 
-            If acWin.HasConsecutiveCPULess2 Then
+            If acWin.DetectedAsAWindowToBeClosed Then
                 lvSubItem.Text = StringTable.GetString16()
                 lvSubItem.ForeColor = Color.OrangeRed
             End If
@@ -254,7 +255,7 @@ Public Class frmMain
                 lvSubItem.ForeColor = Color.Blue
             End Try
 
-            If acWin.IsClosed Then
+            If acWin.Purged Then
                 lvSubItem.Text = StringTable.GetString9()
             End If
 
@@ -264,8 +265,8 @@ Public Class frmMain
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
 
-            If Not acWin.ProcModule Is Nothing Then
-                lvSubItem.Text = acWin.ProcModule.ModuleName
+            If Not acWin.PMainModule Is Nothing Then
+                lvSubItem.Text = acWin.PMainModule.ModuleName
             End If
 
             Try
@@ -273,21 +274,21 @@ Public Class frmMain
             Catch ex As Exception
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
-            lvSubItem.Text = acWin.GetMDIDepth
+            lvSubItem.Text = acWin.Level
 
             Try
                 lvSubItem = lvItem.SubItems(ModalColumn.Index)
             Catch ex As Exception
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
-            lvSubItem.Text = acWin.IsModal
+            lvSubItem.Text = acWin.Modal
 
             Try
                 lvSubItem = lvItem.SubItems(CpuLessColumn.Index)
             Catch ex As Exception
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
-            lvSubItem.Text = acWin.GetIdleTimeInString
+            lvSubItem.Text = acWin.CPULessThan2seconndsSinceInit
 
         Catch ex As Exception
 
@@ -363,13 +364,13 @@ Public Class frmMain
         Dim lvi As ListViewItem = Nothing
 
         If HitTestLinkSubItem(iSubitemNumber, lvi) Then
-            Dim wnf As AcadUserControlledWinInfo = GetTempAcadWinfFromLViewItem(lvi)
+            Dim wnf As WindowApp = GetTempAcadWinfFromLViewItem(lvi)
             If iSubitemNumber = CloseColumn.Index Then
-                wnf.ClearCPULess2()
+                wnf.SendCloseMsg()
                 ' Both link actions add to the same counter.
                 Stats.NumCPULm2Actions += 1
             ElseIf iSubitemNumber = TerminateColumn.Index Then
-                wnf.DoCloseWindow()
+                wnf.TerminateWholeProcess()
                 Stats.NumCPULm2Actions += 1
             End If
         End If
