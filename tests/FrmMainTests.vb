@@ -2,6 +2,7 @@ Public Class FrmMainTests
 
     <Fact>
     Sub TimerTickFillsTheListWithTheAcadWindows()
+        Settings("MinutesDelayToRestart=10")
         Dim main As Long
         Dim p As Process = Acad.Start(main, "Plot")
         Try
