@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Text
-
 Namespace AlviRio
 ''' <summary>
 ''' The Win32 calls that WindowApp and WindowApps make, and the control parameters of the close
