@@ -31,6 +31,53 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Sub LinkCellsCloseAWindowAndEndItsProcessAndAClosedRowIgnoresThem()
+        Settings("MinutesDelayToRestart=10")
+        Dim main As Long
+        Dim p As Process = Acad.Start(main, "Plot")
+        Try
+            Using form As New frmMain()
+                form.Show()
+                form.Size = New Size(1400, 400)
+                Dim rowOf = Function(h As Long) form.WindowList.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(r) r.Text = h.ToString())
+                Pump(Function() WindowsOf(p, Stats.AcadCurUserSession).Count = 2)
+                Dim dialog As Long = WindowsOf(p, Stats.AcadCurUserSession).Single(Function(w) w.HWND <> main).HWND
+                Pump(Function() rowOf(dialog) IsNot Nothing)
+
+                ClickCell(form, rowOf(dialog), form.CloseColumn.Index)
+                Pump(Function() Not clsClosePopUps.IsWindow(CInt(dialog)))
+                Assert.False(clsClosePopUps.IsWindow(CInt(dialog)))
+
+                ' A pass later the closed row is in neither session list, but still shown.
+                Pump(Function() CType(rowOf(dialog).Tag, WindowApp).Purged AndAlso Not Stats.AcadOldUserSession.Any(Function(w) w.HWND = dialog))
+                ClickCell(form, rowOf(dialog), form.TerminateColumn.Index)
+                Assert.False(p.HasExited)
+
+                ClickCell(form, rowOf(main), form.TerminateColumn.Index)
+                Assert.True(p.WaitForExit(5000))
+            End Using
+        Finally
+            Acad.Stop(p, main)
+        End Try
+    End Sub
+
+    ''' <summary>Lets frmMain's timer tick until the condition holds, for up to 20 s.</summary>
+    Private Sub Pump(condition As Func(Of Boolean))
+        Dim deadline As Date = Now.AddSeconds(20)
+        Do Until condition() OrElse Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>Points the cursor at a cell of the list and clicks the list there.</summary>
+    Private Sub ClickCell(form As frmMain, row As ListViewItem, column As Integer)
+        Dim cell As Rectangle = row.SubItems(column).Bounds
+        Cursor.Position = form.WindowList.PointToScreen(New Point(cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2))
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.WindowList, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
     Sub ColumnSorterComparesAsTextAndCountsAMissingSubItemAsEqual()
         Dim a As New ListViewItem({"1", "10.5"})
         Dim b As New ListViewItem({"2", "9.2"})

@@ -86,14 +86,15 @@ Friend Class WindowApps
         ' (GW_HWNDNEXT) walks its siblings in z-order.
         hwnd = clsClosePopUps.GetWindow(hwnd, 5)
         Dim thisruntime As Date = Now
+        unmatchedwinapps.RemoveAll(Function(h) Not clsClosePopUps.IsWindow(CInt(h)))
         For Each ww As WindowApp In Me
             ww.NewlyCollected = False
         Next
 
         Do Until hwnd = 0
             If Not Me.Contains(hwnd) Then
-                ' Once a handle fails the caption filters, it is never tested again in later
-                ' scans.
+                ' Once a handle fails the caption filters, it is not tested again in later scans
+                ' while its window exists.
                 If Not unmatchedwinapps.Contains(hwnd) Then
                 Dim w As WindowApp = New WindowApp(hwnd, Me, captionwctoskip, captionwctoproceed, captiontoskip, captiontoproceed)
                 If w.Matched Then

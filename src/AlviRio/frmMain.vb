@@ -121,13 +121,13 @@ Public Class frmMain
     ''' </summary>
     Private Function GetTempAcadWinfFromLViewItem(ByVal lvi As ListViewItem) As WindowApp
         For Each winf1 As WindowApp In Stats.AcadCurUserSession
-            If winf1.hWnd.ToString = lvi.Text Then
+            If winf1.hWnd = CType(lvi.Tag, WindowApp).hWnd Then
                 Return winf1
             End If
         Next
 
         For Each winf2 As WindowApp In Stats.AcadOldUserSession
-            If winf2.hWnd.ToString = lvi.Text Then
+            If winf2.hWnd = CType(lvi.Tag, WindowApp).hWnd Then
                 Return winf2
             End If
         Next
@@ -142,11 +142,11 @@ Public Class frmMain
 
         Try
 
-            ' Rows are keyed by the window handle text in the first column. This lookup,
-            ' GetTempAcadWinfFromLViewItem and the text given to a new row must produce the same
-            ' string.
+            ' Rows are keyed by the window handle of the WindowApp in their Tag, as this lookup and
+            ' GetTempAcadWinfFromLViewItem read it. The first column shows that handle, with a
+            ' suffix once filling the row has failed.
             For Each AcadWinListViewItem As ListViewItem In WindowList.Items
-                If AcadWinListViewItem.Text = acWin.hWnd.ToString Then
+                If CType(AcadWinListViewItem.Tag, WindowApp).hWnd = acWin.hWnd Then
                     lvItem = AcadWinListViewItem
                     Exit For
                 End If
@@ -365,6 +365,8 @@ Public Class frmMain
 
         If HitTestLinkSubItem(iSubitemNumber, lvi) Then
             Dim wnf As WindowApp = GetTempAcadWinfFromLViewItem(lvi)
+            ' A closed row stays on show after its window has left both session lists.
+            If wnf Is Nothing Then Return
             If iSubitemNumber = CloseColumn.Index Then
                 wnf.SendCloseMsg()
                 ' Both link actions add to the same counter.
@@ -434,6 +436,11 @@ Public Class frmMain
                 Catch ex As Exception
                     result = 0
                 End Try
+            End If
+
+            ' The list's Sorting is not applied to a custom sorter, so descending order is kept here.
+            If lvx.ListView IsNot Nothing AndAlso lvx.ListView.Sorting = SortOrder.Descending Then
+                result = -result
             End If
 
             Return result
