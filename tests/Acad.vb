@@ -28,6 +28,15 @@ Friend Module Acad
         Stats.UpdateStats()
     End Sub
 
+    ''' <summary>Handles window messages, and with them frmMain's timer, until the condition holds or the seconds are up.</summary>
+    Sub Pump(condition As Func(Of Boolean), seconds As Integer)
+        Dim deadline As Date = Now.AddSeconds(seconds)
+        Do Until condition() OrElse Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
     ''' <summary>The windows of process p among those given.</summary>
     Function WindowsOf(p As Process, windows As IEnumerable(Of WindowApp)) As List(Of WindowApp)
         Return windows.Where(Function(w) w.theProcess IsNot Nothing AndAlso w.theProcess.Id = p.Id).ToList()

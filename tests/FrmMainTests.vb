@@ -8,13 +8,9 @@ Public Class FrmMainTests
         Try
             Using form As New frmMain()
                 form.Show()
-                Dim rows As List(Of ListViewItem) = Nothing
-                Dim deadline As Date = Now.AddSeconds(15)
-                Do
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                    rows = form.WindowList.Items.Cast(Of ListViewItem)().Where(Function(r) WindowsOf(p, {CType(r.Tag, WindowApp)}).Any()).ToList()
-                Loop Until rows.Count = 2 OrElse Now > deadline
+                Dim rowsOfP = Function() form.WindowList.Items.Cast(Of ListViewItem)().Where(Function(r) WindowsOf(p, {CType(r.Tag, WindowApp)}).Any()).ToList()
+                Pump(Function() rowsOfP().Count = 2, 15)
+                Dim rows As List(Of ListViewItem) = rowsOfP()
 
                 Dim mainRow As ListViewItem = rows.Single(Function(r) r.Text = main.ToString())
                 Dim dialogRow As ListViewItem = rows.Single(Function(r) r.Text <> main.ToString())
@@ -40,16 +36,16 @@ Public Class FrmMainTests
                 form.Show()
                 form.Size = New Size(1400, 400)
                 Dim rowOf = Function(h As Long) form.WindowList.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(r) r.Text = h.ToString())
-                Pump(Function() WindowsOf(p, Stats.AcadCurUserSession).Count = 2)
+                Pump(Function() WindowsOf(p, Stats.AcadCurUserSession).Count = 2, 15)
                 Dim dialog As Long = WindowsOf(p, Stats.AcadCurUserSession).Single(Function(w) w.HWND <> main).HWND
-                Pump(Function() rowOf(dialog) IsNot Nothing)
+                Pump(Function() rowOf(dialog) IsNot Nothing, 15)
 
                 ClickCell(form, rowOf(dialog), form.CloseColumn.Index)
-                Pump(Function() Not clsClosePopUps.IsWindow(CInt(dialog)))
+                Pump(Function() Not clsClosePopUps.IsWindow(CInt(dialog)), 15)
                 Assert.False(clsClosePopUps.IsWindow(CInt(dialog)))
 
                 ' A pass later the closed row is in neither session list, but still shown.
-                Pump(Function() CType(rowOf(dialog).Tag, WindowApp).Purged AndAlso Not Stats.AcadOldUserSession.Any(Function(w) w.HWND = dialog))
+                Pump(Function() CType(rowOf(dialog).Tag, WindowApp).Purged AndAlso Not Stats.AcadOldUserSession.Any(Function(w) w.HWND = dialog), 15)
                 ClickCell(form, rowOf(dialog), form.TerminateColumn.Index)
                 Assert.False(p.HasExited)
 
@@ -59,15 +55,6 @@ Public Class FrmMainTests
         Finally
             Acad.Stop(p, main)
         End Try
-    End Sub
-
-    ''' <summary>Lets frmMain's timer tick until the condition holds, for up to 20 s.</summary>
-    Private Sub Pump(condition As Func(Of Boolean))
-        Dim deadline As Date = Now.AddSeconds(20)
-        Do Until condition() OrElse Now > deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
     End Sub
 
     ''' <summary>Points the cursor at a cell of the list and clicks the list there.</summary>

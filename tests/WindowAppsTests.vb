@@ -52,10 +52,7 @@ Public Class WindowAppsTests
             Dim watched As New List(Of WindowApp) From {dialog}
 
             dialog.SendCloseMsg()
-            Dim deadline As Date = Now.AddSeconds(5)
-            Do Until dialog.HasExited() OrElse Now > deadline
-                Threading.Thread.Sleep(50)
-            Loop
+            Pump(Function() dialog.HasExited(), 5)
 
             Dim purged As Integer
             Assert.Contains(dialog, apps.PurgeExitedWindows(purged, watched))
@@ -78,10 +75,7 @@ Public Class WindowAppsTests
 
         Assert.True(mainApp.TerminateWholeProcess())
         Assert.True(p.WaitForExit(5000))
-        Dim deadline As Date = Now.AddSeconds(5)
-        Do Until mainApp.HasExited() OrElse Now > deadline
-            Threading.Thread.Sleep(50)
-        Loop
+        Pump(Function() mainApp.HasExited(), 5)
         Assert.False(mainApp.TerminateWholeProcess())
     End Sub
 
