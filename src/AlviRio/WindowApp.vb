@@ -85,16 +85,13 @@ Friend Class WindowApp
 
     Public Sub GetUpdateCaption()
         Dim oKey As String = ""
-        Dim ret As String = ""
-        Dim hwndInt As Integer = CInt(HWND)
-        ret = clsClosePopUps.fGetCaption(hwndInt)
+        Caption = clsClosePopUps.fGetCaption(HWND)
 
         If theProcess IsNot Nothing Then
             If Not HasExited() Then
                 oKey = theProcess.MainWindowTitle
             End If
         End If
-        Caption = ret
 
         ' The check time moves only when the main title changes or on the first call, so it
         ' records when the title last changed. With no process or a closed window, the title

@@ -79,8 +79,6 @@ Friend Class WindowApps
     Friend unmatchedwinapps As New List(Of Long)
     'collect new windows to windowapps 
     Public Sub CollectWindows()
-        Dim WTitle As String = String.Empty
-        Dim WClass As String = String.Empty
         Dim hwnd As Integer = clsClosePopUps.apiGetDesktopWindow()
         ' GetWindow with 5 (GW_CHILD) on the desktop gives the first top-level window, and 2
         ' (GW_HWNDNEXT) walks its siblings in z-order.
