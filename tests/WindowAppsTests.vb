@@ -81,15 +81,15 @@ Public Class WindowAppsTests
 
     <Fact>
     Sub GetUpdateControlParametersSkipsMalformedAndUnknownLines()
-        clsClosePopUps.MaxAlertsAppWide = True
+        clsClosePopUps.CloseModalOnly = True
         clsClosePopUps.SettingsPath = Path.GetTempFileName()
         File.WriteAllLines(clsClosePopUps.SettingsPath, {"MinsRefreshInterval = 3", "a line without equals", "Unknown=7", "SecondsDelayToRestart=0.5", "MinutesDelayToRestart=4"})
         clsClosePopUps.GetUpdateControlParameters()
 
-        Assert.Equal(3, clsClosePopUps.MinsRefreshInterval)
+        Assert.Equal(3, clsClosePopUps.LowestLevelToClose)
         Assert.Equal(0.5, clsClosePopUps.CPULow)
-        Assert.Equal(4.0, clsClosePopUps.MinutesDelayToRestart)
-        Assert.True(clsClosePopUps.MaxAlertsAppWide)
+        Assert.Equal(4.0, clsClosePopUps.MinutesOpenBeforeClose)
+        Assert.True(clsClosePopUps.CloseModalOnly)
     End Sub
 
 End Class

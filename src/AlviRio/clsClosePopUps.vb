@@ -19,12 +19,12 @@ Friend Class clsClosePopUps
     Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 
     ' The control parameters; frmMain's status bar shows them in this order.
-    Public Shared MinsRefreshInterval As Integer = 1 ' lowest nest level that is closed
-    Public Shared MaxAlertsPerWindow As Integer = 2 ' highest nest level, also WindowApps.maxLevel
-    Public Shared MaxAlertsAppWide As Boolean = True ' close modal windows only
-    Public Shared SpaceAlerttoRestartApp As Boolean = True ' close only while the process is idle
+    Public Shared LowestLevelToClose As Integer = 1 ' lowest nest level that is closed
+    Public Shared HighestLevelToClose As Integer = 2 ' highest nest level, also WindowApps.maxLevel
+    Public Shared CloseModalOnly As Boolean = True ' close modal windows only
+    Public Shared CloseIdleOnly As Boolean = True ' close only while the process is idle
     Public Shared CPULow As Double = 2 ' CPU seconds that still count as idle
-    Public Shared MinutesDelayToRestart As Double = 0.1 ' minutes a window is open before it is closed
+    Public Shared MinutesOpenBeforeClose As Double = 0.1 ' minutes a window is open before it is closed
 
     Public Shared SettingsPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "config.ini")
 
@@ -36,7 +36,8 @@ Friend Class clsClosePopUps
 
     ''' <summary>
     ''' Reads key=value lines. A line without '=' or with an unknown key is skipped, and a
-    ''' parameter the file leaves out keeps its value.
+    ''' parameter the file leaves out keeps its value. The keys keep the names that settings files
+    ''' use.
     ''' </summary>
     Public Shared Sub GetUpdateControlParameters()
         If Not File.Exists(SettingsPath) Then Return
@@ -45,12 +46,12 @@ Friend Class clsClosePopUps
             If i < 0 Then Continue For
             Dim value As String = line.Substring(i + 1).Trim()
             Select Case line.Substring(0, i).Trim()
-                Case "MinsRefreshInterval" : MinsRefreshInterval = CInt(value)
-                Case "MaxAlertsPerWindow" : MaxAlertsPerWindow = CInt(value)
-                Case "MaxAlertsAppWide" : MaxAlertsAppWide = CBool(value)
-                Case "SpaceAlerttoRestartApp" : SpaceAlerttoRestartApp = CBool(value)
+                Case "MinsRefreshInterval" : LowestLevelToClose = CInt(value)
+                Case "MaxAlertsPerWindow" : HighestLevelToClose = CInt(value)
+                Case "MaxAlertsAppWide" : CloseModalOnly = CBool(value)
+                Case "SpaceAlerttoRestartApp" : CloseIdleOnly = CBool(value)
                 Case "SecondsDelayToRestart" : CPULow = Val(value)
-                Case "MinutesDelayToRestart" : MinutesDelayToRestart = Val(value)
+                Case "MinutesDelayToRestart" : MinutesOpenBeforeClose = Val(value)
             End Select
         Next
     End Sub

@@ -31,17 +31,17 @@ Public Class frmMain
 
     Private Sub UpdateStatusBar()
         ConfigLabel.Text = StringTable.GetString1() & _
-                                clsClosePopUps.MinsRefreshInterval.ToString() & _
+                                clsClosePopUps.LowestLevelToClose.ToString() & _
                                 StringTable.GetString2() & _
-                                clsClosePopUps.MaxAlertsPerWindow.ToString() & _
+                                clsClosePopUps.HighestLevelToClose.ToString() & _
                                 StringTable.GetString3() & _
-                                clsClosePopUps.MaxAlertsAppWide.ToString() & _
+                                clsClosePopUps.CloseModalOnly.ToString() & _
                                 StringTable.GetString4() & _
-                                clsClosePopUps.SpaceAlerttoRestartApp.ToString() & _
+                                clsClosePopUps.CloseIdleOnly.ToString() & _
                                 StringTable.GetString5() & _
                                 clsClosePopUps.CPULow.ToString() & _
                                 StringTable.GetString6() & _
-                                clsClosePopUps.MinutesDelayToRestart.ToString() & _
+                                clsClosePopUps.MinutesOpenBeforeClose.ToString() & _
                                 StringTable.GetString7()
     End Sub
 

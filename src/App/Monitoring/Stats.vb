@@ -19,7 +19,7 @@ Friend Module Stats
         Try
             If Windows Is Nothing Then
                 Windows = New WindowApps()
-                Windows.maxLevel = clsClosePopUps.MaxAlertsPerWindow
+                Windows.maxLevel = clsClosePopUps.HighestLevelToClose
             End If
             Windows.CollectWindows()
 
@@ -37,10 +37,10 @@ Friend Module Stats
 
             For Each w As WindowApp In AcadCurUserSession
                 If Not w.DetectedAsAWindowToBeClosed AndAlso
-                        w.Level >= clsClosePopUps.MinsRefreshInterval AndAlso w.Level <= clsClosePopUps.MaxAlertsPerWindow AndAlso
-                        (w.Modal OrElse Not clsClosePopUps.MaxAlertsAppWide) AndAlso
-                        (w.CPULessThan2seconndsSinceInit OrElse Not clsClosePopUps.SpaceAlerttoRestartApp) AndAlso
-                        w.ExistingTime.TotalMinutes >= clsClosePopUps.MinutesDelayToRestart Then
+                        w.Level >= clsClosePopUps.LowestLevelToClose AndAlso w.Level <= clsClosePopUps.HighestLevelToClose AndAlso
+                        (w.Modal OrElse Not clsClosePopUps.CloseModalOnly) AndAlso
+                        (w.CPULessThan2seconndsSinceInit OrElse Not clsClosePopUps.CloseIdleOnly) AndAlso
+                        w.ExistingTime.TotalMinutes >= clsClosePopUps.MinutesOpenBeforeClose Then
                     w.DetectedAsAWindowToBeClosed = True
                     File.AppendAllText(LogFile, Now.ToString() & " closing " & w.ToString() & Environment.NewLine)
                     w.SendCloseMsg()
