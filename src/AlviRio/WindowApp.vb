@@ -47,7 +47,7 @@ Friend Class WindowApp
             If(PMainModule IsNot Nothing, PMainModule.ModuleName, "") &
             ", Level = " & Level.ToString() & ", Modal = " & Modal.ToString() &
             ", CPULessThan2secs = " & CPULessThan2seconds.ToString() &
-            ", CPULessThan2secsSinceInit = " & CPULessThan2seconndsSinceInit.ToString()
+            ", CPULessThan2secsSinceInit = " & CPULessThan2secondsSinceInit.ToString()
 
     End Function
 
@@ -68,7 +68,7 @@ Friend Class WindowApp
         End Get
     End Property
 
-    Public ReadOnly Property CPULessThan2seconndsSinceInit() As Boolean
+    Public ReadOnly Property CPULessThan2secondsSinceInit() As Boolean
         Get
             If HasExited() Then
                 Return False
@@ -84,20 +84,20 @@ Friend Class WindowApp
     End Property
 
     Public Sub GetUpdateCaption()
-        Dim oKey As String = ""
+        Dim mainWindowTitle As String = ""
         Caption = clsClosePopUps.fGetCaption(HWND)
 
         If theProcess IsNot Nothing Then
             If Not HasExited() Then
-                oKey = theProcess.MainWindowTitle
+                mainWindowTitle = theProcess.MainWindowTitle
             End If
         End If
 
         ' The check time moves only when the main title changes or on the first call, so it
         ' records when the title last changed. With no process or a closed window, the title
         ' becomes empty.
-        If oKey <> MainTitle OrElse MainTitle Is Nothing Then
-            MainTitle = oKey
+        If mainWindowTitle <> MainTitle OrElse MainTitle Is Nothing Then
+            MainTitle = mainWindowTitle
             captionandtitlechecktime = Now
         End If
 
@@ -189,12 +189,12 @@ Friend Class WindowApp
                 If captionwctoskip Is Nothing OrElse Not scaption Like captionwctoskip.ToLower Then
                     If captionwctoproceed Is Nothing OrElse scaption Like captionwctoproceed.ToLower Then
                         Matched = True
-                        Dim pid_ver As IntPtr
-                        clsClosePopUps.GetWindowThreadProcessId(CType(windowHandle, IntPtr), pid_ver)
+                        Dim pid As IntPtr
+                        clsClosePopUps.GetWindowThreadProcessId(CType(windowHandle, IntPtr), pid)
                         ' The process may already be gone; theProcess then stays Nothing and no
                         ' process data is gathered.
                         Try
-                            theProcess = Process.GetProcessById(pid_ver.ToInt32())
+                            theProcess = Process.GetProcessById(pid.ToInt32())
                         Catch ex As Exception
                         End Try
 

@@ -288,7 +288,7 @@ Public Class frmMain
             Catch ex As Exception
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
-            lvSubItem.Text = acWin.CPULessThan2seconndsSinceInit
+            lvSubItem.Text = acWin.CPULessThan2secondsSinceInit
 
         Catch ex As Exception
 

@@ -39,7 +39,7 @@ Friend Module Stats
                 If Not w.DetectedAsAWindowToBeClosed AndAlso
                         w.Level >= clsClosePopUps.LowestLevelToClose AndAlso w.Level <= clsClosePopUps.HighestLevelToClose AndAlso
                         (w.Modal OrElse Not clsClosePopUps.CloseModalOnly) AndAlso
-                        (w.CPULessThan2seconndsSinceInit OrElse Not clsClosePopUps.CloseIdleOnly) AndAlso
+                        (w.CPULessThan2secondsSinceInit OrElse Not clsClosePopUps.CloseIdleOnly) AndAlso
                         w.ExistingTime.TotalMinutes >= clsClosePopUps.MinutesOpenBeforeClose Then
                     w.DetectedAsAWindowToBeClosed = True
                     File.AppendAllText(LogFile, Now.ToString() & " closing " & w.ToString() & Environment.NewLine)
