@@ -86,7 +86,7 @@ Public Class frmMain
             If tempAcadWni.Purged Then
                 Dim span As TimeSpan = Now - tempAcadWni.purgedtime
                 ' 2.5 * 6 = 15 seconds, six ticks of the 2500 ms timer. A closed row stays on show
-                ' that long after dtClosed and is then dropped.
+                ' that long after purgedtime and is then dropped.
                 If span.TotalSeconds > 2.5 * 6 Then
                     'remove it from the listview
                     itemsToRemove.Add(lvi)
@@ -221,8 +221,8 @@ Public Class frmMain
                 lvSubItem = lvItem.SubItems.Add(StringTable.GetString9())
             End Try
 
-            ' Reset to the placeholder every refresh so a closed or not-started window does not
-            ' keep an old CPU figure.
+            ' Reset to the placeholder every refresh so a closed window or one with no process does
+            ' not keep an old CPU figure.
             lvSubItem.Text = StringTable.GetString9()
             If Not acWin.Purged AndAlso Not acWin.theProcess Is Nothing AndAlso _
                     Not acWin.HasExited Then
